@@ -1,0 +1,172 @@
+Imports System.Text
+Imports System.Windows.Forms
+Imports Syvoza.slBase
+Imports Syvoza.slBase.extDefs
+Imports Syvoza.slTools
+Imports Syvoza.slConnect
+
+Public Class frmDetail
+
+
+  Public Shared Sub InitModule()
+
+  End Sub
+
+  Public Shared Sub AddMenuItems(ByVal buttons As List(Of cMenuDest))
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Export lignes ventes", "ExportLignesVente", My.Resources.DbExport, "Export des lignes de vente sur une période"))
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Export ventes", "ExportVentes", My.Resources.DbExport, "Export des ventes et des règlements sur une période"))
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Export stats achats", "ExportStatA", My.Resources.DbExport, "Export des stats achats sur une période"))
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Export détail rétrocessions", "ExportRetroDetail", My.Resources.DbExport, "Export des articles rétrocédés sur une période"))
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Export rétrocessions", "ExportRetro", My.Resources.DbExport, "Export des bons de rétrocession sur une période"))
+
+    buttons.Add(New cMenuDest("rbTabFiches", "Export"))
+
+    buttons.Add(New cMenuDest("rbTabFiches", "Export", "Mise à jour", "UpdateExtModule", My.Resources.update_32, "Mise à jour du module"))
+
+  End Sub
+
+  Public Shared Sub AddModuleAssociatedFiles(ByRef associatedFiles As List(Of cExtModuleAssociatedFile))
+
+    ' The host must pass an existing list.
+    If associatedFiles Is Nothing Then Throw New ArgumentNullException(NameOf(associatedFiles))
+
+
+  End Sub
+
+
+  Public Shared Sub ExportRetro()
+    'generation d'un export des bons de retro et leus articles
+    'seulement les type 3 4 5 6
+    Dim frmWait As New frmStatus
+
+    'Choix de la période
+    Dim StartDate As DateTime
+    Dim EndDate As DateTime
+
+    Using frm As New frmEnterDates
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      StartDate = frm.StartDate
+      EndDate = frm.EndDate
+    End Using
+
+    Using dc As New extExportData.dcExportDataContext(defs.gDBConfigMgr.cxString)
+
+      Dim sb As New Text.StringBuilder
+
+      ' Store selection ignores type and tempo. A store can therefore yield no lines below,
+      ' which the Count check handles.
+      Dim selMag = From m In dc.FournMags _
+       Join c In dc.LivraisonRetours On m.id Equals c.idMag _
+       Where m.type = 2 And c.dateLivr >= StartDate And c.dateLivr <= EndDate _
+       Select New With {.id = m.id, .raison_sociale = m.raison_sociale}
+
+      ' Distinct collapses the one-row-per-slip join into one entry per store, so each store is
+      ' exported once.
+      Dim reqMag = selMag.Distinct.ToDictionary(Function(x) x.id, Function(y) y.raison_sociale)
+
+      Dim sbCsv As New StringBuilder
+
+      Dim typesRetro As New List(Of Integer)(New Integer() {3, 4, 5, 6})
+
+      Try
+        For Each mag In reqMag
+
+          frmWait.Show($"Export du magasin {mag.ToString()} en cours ...")
+
+          Dim req = (From l In dc.LivraisonRetours
+                     Join dst In dc.FournMags On l.idFourn Equals dst.id
+                     Join ll In dc.LigneLivr On l.id Equals ll.idLivr
+                     Where typesRetro.Contains(l.type) _
+                     And Not l.tempo _
+                     And l.idMag = mag.Key _
+                     And l.dateLivr >= StartDate _
+                     And l.dateLivr <= EndDate _
+                     Group By l.id, l.type, l.numero, l.dateLivr, destinataire = dst.raison_sociale, l.pointe
+                     Into qtt = Sum(ll.quantite), montant = Sum(ll.prixAchat * ll.quantite)).ToList()
+
+          ' Stores without matching slips write no file and are left out of the result list.
+          If req.Count <> 0 Then
+
+            'Status de la rétro
+            Dim StatusList = (From lg In dc.Logs
+                              Join l In dc.LivraisonRetours On lg.idInterne Equals l.id
+                              Where typesRetro.Contains(l.type) _
+                              And Not l.tempo _
+                              And l.idMag = mag.Key _
+                              And l.dateLivr >= StartDate _
+                              And l.dateLivr <= EndDate _
+                              And lg.operation.StartsWith("Pointage") _
+                              And lg.typeOp = 1
+                              Order By lg.date Descending
+                              Select New With {.id = l.id, .date = lg.date}).ToList()
+
+
+            Dim file As String = $"{ Application.StartupPath}\Data\Retrocessions_{mag.Value}_{StartDate: yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+            ' The builder is reused across stores, so it is cleared to keep each file to its own
+            ' store.
+            sbCsv.Clear()
+
+            sbCsv.AppendLine("Numéro;date;Expéditeur;Destinataire;Qte;Mt. Entrée;Mt. Sortie;Pointé;Date")
+
+            For Each l1 In req
+
+              Dim Direction As Integer
+              Dim dtPointage As String
+
+              ' Types 5 and 6 count as inbound, 3 and 4 as outbound. The sign of the quantity
+              ' and the amount column follow from this: a type 3 slip with qtt 4 is written as
+              ' -4, with its amount under "Mt. Sortie".
+              If l1.type = 5 Or l1.type = 6 Then Direction = 1 Else Direction = -1
+
+              ' StatusList is sorted by log date descending, so this picks the latest "Pointage"
+              ' log for the slip. A slip with no such log gets an empty date.
+              Dim StatusLine = StatusList.FirstOrDefault(Function(x) (x.id = l1.id))
+              If StatusLine Is Nothing Then
+                dtPointage = ""
+              Else
+                dtPointage = StatusLine.date.ToString("d")
+              End If
+
+              Dim Ligne = String.Format("{0};{1:dd/MM/yyyy};{2};{3};{4};{5};{6};{7};{8}", l1.numero, l1.dateLivr,
+                                        mag.Value,
+                                         l1.destinataire,
+                                         Direction * l1.qtt,
+                                         If(Direction = 1, l1.montant.ToString(), ""),
+                                         If(Direction = -1, l1.montant.ToString(), ""),
+                                         If(l1.pointe, "oui", ""), dtPointage)
+
+              sbCsv.AppendLine(Ligne)
+
+              ' Keeps the status window responsive during long stores.
+              Application.DoEvents()
+            Next
+            ' Encoding.Default writes in the system ANSI code page.
+            IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+            sb.AppendLine(file)
+          End If
+        Next
+
+        frmWait.Hide()
+
+        ' A non-empty list means at least one file was written.
+        If sb.Length Then
+          Using frm As New frmExtendedMessage
+            frm.Add(sb.ToString(), frmExtendedMessage.MessageLevel.Info)
+            frm.ShowDialog("Résultat de l'export des bons de rétrocession", "Voici la liste des fichiers générés:")
+          End Using
+        Else
+          SyvozaMessage.Show("Aucun bon de rétrocession n'a été trouvée sur la période", "Export des rétrocessions")
+        End If
+
+      Catch ex As Exception
+        ' Hides the status window before the wrapped exception propagates, so it is not left on
+        ' screen.
+        frmWait.Hide()
+        Throw New cTools.SyvozaException("Erreur lors de l'export des rétrocessions", ex)
+      End Try
+
+    End Using
+  End Sub
+
+End Class
