@@ -101,7 +101,7 @@ Public Class frmDetail
                               Select New With {.id = l.id, .date = lg.date}).ToList()
 
 
-            Dim file As String = $"{ Application.StartupPath}\Data\Retrocessions_{mag.Value}_{StartDate: yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+            Dim file As String = $"{ Application.StartupPath}\Data\Retrocessions_{mag.Value}_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
 
             ' The builder is reused across stores, so it is cleared to keep each file to its own
             ' store.
