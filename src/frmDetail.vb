@@ -169,4 +169,100 @@ Public Class frmDetail
     End Using
   End Sub
 
+  Public Shared Sub ExportRetroDetail()
+    'generation d'un export des articles des bons de retro
+    'seulement les type 3 4 5 6
+    Dim frmWait As New frmStatus
+
+    'Choix de la période
+    Dim StartDate As DateTime
+    Dim EndDate As DateTime
+
+    Using frm As New frmEnterDates
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      StartDate = frm.StartDate
+      EndDate = frm.EndDate
+    End Using
+
+    Using dc As New extExportData.dcExportDataContext(defs.gDBConfigMgr.cxString)
+
+      Dim sb As New Text.StringBuilder
+
+      Dim selMag = From m In dc.FournMags _
+       Join c In dc.LivraisonRetours On m.id Equals c.idMag _
+       Where m.type = 2 And c.dateLivr >= StartDate And c.dateLivr <= EndDate _
+       Select New With {.id = m.id, .raison_sociale = m.raison_sociale}
+
+      Dim reqMag = selMag.Distinct.ToDictionary(Function(x) x.id, Function(y) y.raison_sociale)
+
+      Dim sbCsv As New StringBuilder
+
+      Dim typesRetro As New List(Of Integer)(New Integer() {3, 4, 5, 6})
+
+      Try
+        For Each mag In reqMag
+
+          frmWait.Show($"Export du magasin {mag.Value} en cours ...")
+
+          Dim req = (From l In dc.LivraisonRetours
+                     Join dst In dc.FournMags On l.idFourn Equals dst.id
+                     Join ll In dc.LigneLivr On l.id Equals ll.idLivr
+                     Where typesRetro.Contains(l.type) _
+                     And Not l.tempo _
+                     And l.idMag = mag.Key _
+                     And l.dateLivr >= StartDate _
+                     And l.dateLivr <= EndDate
+                     Select l.numero, l.type, l.dateLivr, destinataire = dst.raison_sociale, ll.Article.codeB_EAN,
+                            modele = ll.Article.Model.nom, couleur = ll.Article.couleur.nom, taille = ll.Article.Taille.nom,
+                            ll.quantite, ll.prixAchat, ll.prixVente).ToList()
+
+          If req.Count <> 0 Then
+
+            Dim file As String = $"{ Application.StartupPath}\Data\RetrocessionsDetail_{mag.Value}_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+            sbCsv.Clear()
+
+            sbCsv.AppendLine("Numéro;date;Expéditeur;Destinataire;Code barre;Modèle;Couleur;Taille;Qte;P.A.;P.V.")
+
+            For Each l1 In req
+
+              ' Same direction as ExportRetro: types 5 and 6 count as inbound, 3 and 4 as outbound.
+              Dim Direction As Integer
+              If l1.type = 5 Or l1.type = 6 Then Direction = 1 Else Direction = -1
+
+              Dim Ligne = String.Format("{0};{1:dd/MM/yyyy};{2};{3};{4};{5};{6};{7};{8};{9};{10}", l1.numero, l1.dateLivr,
+                                        mag.Value,
+                                        l1.destinataire,
+                                        l1.codeB_EAN, l1.modele, l1.couleur, l1.taille,
+                                        Direction * l1.quantite,
+                                        l1.prixAchat, l1.prixVente)
+
+              sbCsv.AppendLine(Ligne)
+
+              Application.DoEvents()
+            Next
+            IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+            sb.AppendLine(file)
+          End If
+        Next
+
+        frmWait.Hide()
+
+        If sb.Length Then
+          Using frm As New frmExtendedMessage
+            frm.Add(sb.ToString(), frmExtendedMessage.MessageLevel.Info)
+            frm.ShowDialog("Résultat de l'export du détail des rétrocessions", "Voici la liste des fichiers générés:")
+          End Using
+        Else
+          SyvozaMessage.Show("Aucun article rétrocédé n'a été trouvé sur la période", "Export du détail des rétrocessions")
+        End If
+
+      Catch ex As Exception
+        frmWait.Hide()
+        Throw New cTools.SyvozaException("Erreur lors de l'export du détail des rétrocessions", ex)
+      End Try
+
+    End Using
+  End Sub
+
 End Class

@@ -6,12 +6,9 @@ Imports Xunit
 
 Public Class ExportRetroTests
 
-  Private Shared ReadOnly Stores As String =
-    "INSERT INTO dbo.""FournMag"" VALUES (1, 2, 'Mag A'), (2, 2, 'Mag B'), (3, 1, 'Fourn C'), (4, 2, 'Mag D');"
-
   <Fact>
   Public Sub WritesOneFilePerStoreWithSignedQuantitiesAmountsAndLatestPointage()
-    TestHost.Prepare(Stores &
+    TestHost.Prepare(TestHost.Stores &
       "INSERT INTO dbo.""LivraisonRetour"" (""id"", ""type"", ""idMag"", ""idFourn"", ""numero"", ""dateLivr"", ""pointe"", ""tempo"") VALUES
          (10, 3, 1, 2, 'N10', '2026-03-05', 1, 0), (11, 5, 1, 3, 'N11', '2026-03-10', 0, 0),
          (12, 4, 2, 3, 'N12', '2026-03-31 23:00', NULL, 0), (13, 6, 2, 1, 'N13', '2026-03-01', NULL, 0),
@@ -42,7 +39,7 @@ Public Class ExportRetroTests
 
   <Fact>
   Public Sub SaysSoAndWritesNothingWhenNoSlipIsInThePeriod()
-    TestHost.Prepare(Stores &
+    TestHost.Prepare(TestHost.Stores &
       "INSERT INTO dbo.""LivraisonRetour"" (""id"", ""type"", ""idMag"", ""idFourn"", ""numero"", ""dateLivr"", ""tempo"") VALUES
          (10, 3, 1, 2, 'N10', '2026-02-28 23:59', 0);
        INSERT INTO dbo.""LigneLivr"" (""idLivr"", ""idArt"", ""quantite"", ""prixAchat"", ""prixVente"") VALUES (10, 1, 1, 1, 1);")
@@ -55,7 +52,7 @@ Public Class ExportRetroTests
 
   <Fact>
   Public Sub WrapsADatabaseErrorAndHidesTheStatusWindow()
-    TestHost.Prepare(Stores &
+    TestHost.Prepare(TestHost.Stores &
       "INSERT INTO dbo.""LivraisonRetour"" (""id"", ""type"", ""idMag"", ""idFourn"", ""numero"", ""dateLivr"", ""tempo"") VALUES
          (10, 3, 1, 2, 'N10', '2026-03-05', 0);
        INSERT INTO dbo.""LigneLivr"" (""idLivr"", ""idArt"", ""quantite"", ""prixAchat"", ""prixVente"") VALUES (10, 1, 1, 1, 1);

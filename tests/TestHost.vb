@@ -17,6 +17,17 @@ Friend Class TestHost
 
   Public Shared ReadOnly DataFolder As String = Path.Combine(Application.StartupPath, "Data")
 
+  ''' <summary>Three stores (type 2) and a supplier.</summary>
+  Public Const Stores As String = "INSERT INTO dbo.""FournMag"" VALUES (1, 2, 'Mag A'), (2, 2, 'Mag B'), (3, 1, 'Fourn C'), (4, 2, 'Mag D');"
+
+  ''' <summary>Two articles with their models, colours and sizes; size 3 serves as a length.</summary>
+  Public Const Articles As String =
+    "INSERT INTO dbo.""Model"" (""id"", ""nom"", ""idSCat"", ""idFourn"", ""idGri1"", ""visible"", ""poids"", ""volume"", ""PA"", ""PV"") VALUES
+       (1, 'Chemise', 1, 3, 1, 1, 0, 0, 10, 25), (2, 'Jean', 1, 3, 1, 1, 0, 0, 20, 50);
+     INSERT INTO dbo.""couleur"" VALUES (1, 'Bleu'), (2, 'Noir');
+     INSERT INTO dbo.""Taille"" VALUES (1, 'M'), (2, '42'), (3, 'L34');
+     INSERT INTO dbo.""Article"" (""id"", ""idMod"", ""idCoul"", ""idTail"", ""dernierPA"", ""codeB_EAN"") VALUES (1, 1, 1, 1, 10, '111'), (2, 2, 2, 2, 20, '222');"
+
   ''' <summary>Empties the Data folder and the database, then inserts the test's rows.</summary>
   Public Shared Sub Prepare(rows As String)
     defs.gDBConfigMgr.cxString = ConfigurationManager.AppSettings("cxString")
