@@ -39,6 +39,24 @@ Partial Public Class dcExportDataContext
 			Return Me.GetTable(Of Log)
 		End Get
 	End Property
+	
+	Public ReadOnly Property TicketLignes() As System.Data.Linq.Table(Of TicketLigne)
+		Get
+			Return Me.GetTable(Of TicketLigne)
+		End Get
+	End Property
+	
+	Public ReadOnly Property Tickets() As System.Data.Linq.Table(Of Ticket)
+		Get
+			Return Me.GetTable(Of Ticket)
+		End Get
+	End Property
+	
+	Public ReadOnly Property Caisses() As System.Data.Linq.Table(Of Caisse)
+		Get
+			Return Me.GetTable(Of Caisse)
+		End Get
+	End Property
 End Class
 
 <Global.System.Data.Linq.Mapping.TableAttribute(Name:="dbo.FournMag")>  _

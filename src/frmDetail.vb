@@ -265,4 +265,96 @@ Public Class frmDetail
     End Using
   End Sub
 
+  Public Shared Sub ExportLignesVente()
+    'generation d'un export des lignes de vente
+    'un fichier pour tous les magasins ou un fichier par magasin
+    Dim frmWait As New frmStatus
+
+    'Choix de la période
+    Dim StartDate As DateTime
+    Dim EndDate As DateTime
+
+    Using frm As New frmEnterDates
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      StartDate = frm.StartDate
+      EndDate = frm.EndDate
+    End Using
+
+    'Options de l'export
+    Dim UnFichierParMag As Boolean
+    Dim FiltreRemise As Boolean
+
+    Using frm As New frmLignesVenteOptions
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      UnFichierParMag = frm.chkUnFichierParMag.Checked
+      FiltreRemise = frm.chkFiltreRemise.Checked
+    End Using
+
+    Using dc As New extExportData.dcExportDataContext(defs.gDBConfigMgr.cxString)
+
+      Dim sb As New Text.StringBuilder
+
+      Dim sbCsv As New StringBuilder
+
+      Try
+        frmWait.Show("Export des lignes de vente en cours ...")
+
+        ' The store of a receipt is the store of its till.
+        Dim selLignes = From tl In dc.TicketLignes
+                        Join t In dc.Tickets On tl.idTicket Equals t.id
+                        Join c In dc.Caisses On t.idCaisse Equals c.id
+                        Join m In dc.FournMags On c.idMag Equals m.id
+                        Where t.heure >= StartDate _
+                        And t.heure <= EndDate
+                        Select magasin = m.raison_sociale, t.heure, ticket = t.id, tl.Article.codeB_EAN,
+                               modele = tl.Article.Model.nom, couleur = tl.Article.couleur.nom, taille = tl.Article.Taille.nom,
+                               tl.quantite, tl.pVente, tl.remise, typeRemise = tl.TypeRemise.nom, tl.TVA, tl.pAchat
+
+        ' A line without discount has remise empty or 0: the comparison leaves out both.
+        If FiltreRemise Then selLignes = From l In selLignes Where l.remise <> 0
+
+        ' One group per file: every store together, or one store each.
+        Dim req = selLignes.ToList().GroupBy(Function(x) If(UnFichierParMag, "_" & x.magasin, ""))
+
+        For Each fichier In req
+
+          Dim file As String = $"{ Application.StartupPath}\Data\LignesVentes{fichier.Key}_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+          sbCsv.Clear()
+
+          sbCsv.AppendLine("Magasin;Date;Ticket;Code barre;Modèle;Couleur;Taille;Qte;P.V.;Remise;Type remise;TVA;P.A.")
+
+          For Each l1 In fichier
+
+            Dim Ligne = String.Format("{0};{1:dd/MM/yyyy};{2};{3};{4};{5};{6};{7};{8};{9};{10};{11};{12}", l1.magasin, l1.heure,
+                                      l1.ticket, l1.codeB_EAN, l1.modele, l1.couleur, l1.taille,
+                                      l1.quantite, l1.pVente, l1.remise, l1.typeRemise, l1.TVA, l1.pAchat)
+
+            sbCsv.AppendLine(Ligne)
+
+            Application.DoEvents()
+          Next
+          IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+          sb.AppendLine(file)
+        Next
+
+        frmWait.Hide()
+
+        If sb.Length Then
+          Using frm As New frmExtendedMessage
+            frm.Add(sb.ToString(), frmExtendedMessage.MessageLevel.Info)
+            frm.ShowDialog("Résultat de l'export des lignes de vente", "Voici la liste des fichiers générés:")
+          End Using
+        Else
+          SyvozaMessage.Show("Aucune ligne de vente n'a été trouvée sur la période", "Export des lignes de vente")
+        End If
+
+      Catch ex As Exception
+        frmWait.Hide()
+        Throw New cTools.SyvozaException("Erreur lors de l'export des lignes de vente", ex)
+      End Try
+
+    End Using
+  End Sub
+
 End Class
