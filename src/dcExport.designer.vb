@@ -57,6 +57,12 @@ Partial Public Class dcExportDataContext
 			Return Me.GetTable(Of Caisse)
 		End Get
 	End Property
+	
+	Public ReadOnly Property TicketReglements() As System.Data.Linq.Table(Of TicketReglement)
+		Get
+			Return Me.GetTable(Of TicketReglement)
+		End Get
+	End Property
 End Class
 
 <Global.System.Data.Linq.Mapping.TableAttribute(Name:="dbo.FournMag")>  _

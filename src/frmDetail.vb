@@ -357,4 +357,98 @@ Public Class frmDetail
     End Using
   End Sub
 
+  Public Shared Sub ExportVentes()
+    'generation d'un export des ventes et de leurs règlements
+    Dim frmWait As New frmStatus
+
+    'Choix de la période
+    Dim StartDate As DateTime
+    Dim EndDate As DateTime
+
+    Using frm As New frmEnterDates
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      StartDate = frm.StartDate
+      EndDate = frm.EndDate
+    End Using
+
+    Using dc As New extExportData.dcExportDataContext(defs.gDBConfigMgr.cxString)
+
+      Dim sb As New Text.StringBuilder
+
+      Dim sbCsv As New StringBuilder
+
+      Try
+        frmWait.Show("Export des ventes en cours ...")
+
+        ' The store of a receipt is the store of its till.
+        Dim selVentes = From t In dc.Tickets
+                        Join c In dc.Caisses On t.idCaisse Equals c.id
+                        Join m In dc.FournMags On c.idMag Equals m.id
+                        Where t.heure >= StartDate _
+                        And t.heure <= EndDate
+                        Select magasin = m.raison_sociale, t
+
+        Dim req = selVentes.ToList()
+
+        If req.Count <> 0 Then
+
+          Dim reqReglements = (From v In selVentes
+                               Join r In dc.TicketReglements On v.t.id Equals r.idTicket
+                               Select v.magasin, v.t.id, v.t.heure, r.libelle, r.montant).ToList()
+
+          Dim file As String = $"{ Application.StartupPath}\Data\Ventes_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+          sbCsv.Clear()
+
+          sbCsv.AppendLine("Magasin;Caisse;Ticket;Date;Vendeur;Client;Montant")
+
+          For Each v In req
+
+            Dim Ligne = String.Format("{0};{1};{2};{3:dd/MM/yyyy HH:mm};{4};{5};{6}", v.magasin, v.t.idCaisse, v.t.id, v.t.heure,
+                                      v.t.idVendeur, v.t.nomClient, v.t.montant)
+
+            sbCsv.AppendLine(Ligne)
+
+            Application.DoEvents()
+          Next
+          IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+          sb.AppendLine(file)
+
+          file = $"{ Application.StartupPath}\Data\Reglements_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+          sbCsv.Clear()
+
+          sbCsv.AppendLine("Magasin;Ticket;Date;Règlement;Montant")
+
+          For Each r In reqReglements
+
+            Dim Ligne = String.Format("{0};{1};{2:dd/MM/yyyy HH:mm};{3};{4}", r.magasin, r.id, r.heure, r.libelle, r.montant)
+
+            sbCsv.AppendLine(Ligne)
+
+            Application.DoEvents()
+          Next
+          IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+          sb.AppendLine(file)
+        End If
+
+        frmWait.Hide()
+
+        If sb.Length Then
+          Using frm As New frmExtendedMessage
+            frm.Add(sb.ToString(), frmExtendedMessage.MessageLevel.Info)
+            frm.ShowDialog("Résultat de l'export des ventes", "Voici la liste des fichiers générés:")
+          End Using
+        Else
+          SyvozaMessage.Show("Aucune vente n'a été trouvée sur la période", "Export des ventes")
+        End If
+
+      Catch ex As Exception
+        frmWait.Hide()
+        Throw New cTools.SyvozaException("Erreur lors de l'export des ventes", ex)
+      End Try
+
+    End Using
+  End Sub
+
 End Class
