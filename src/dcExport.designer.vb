@@ -63,6 +63,12 @@ Partial Public Class dcExportDataContext
 			Return Me.GetTable(Of TicketReglement)
 		End Get
 	End Property
+	
+	Public ReadOnly Property StatAchats() As System.Data.Linq.Table(Of StatAchat)
+		Get
+			Return Me.GetTable(Of StatAchat)
+		End Get
+	End Property
 End Class
 
 <Global.System.Data.Linq.Mapping.TableAttribute(Name:="dbo.FournMag")>  _

@@ -451,4 +451,76 @@ Public Class frmDetail
     End Using
   End Sub
 
+  Public Shared Sub ExportStatA()
+    'generation d'un export des stats achats
+    Dim frmWait As New frmStatus
+
+    'Choix de la période
+    Dim StartDate As DateTime
+    Dim EndDate As DateTime
+
+    Using frm As New frmEnterDates
+      If frm.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
+      StartDate = frm.StartDate
+      EndDate = frm.EndDate
+    End Using
+
+    Using dc As New extExportData.dcExportDataContext(defs.gDBConfigMgr.cxString)
+
+      Dim sb As New Text.StringBuilder
+
+      Dim sbCsv As New StringBuilder
+
+      Try
+        frmWait.Show("Export des stats achats en cours ...")
+
+        ' Taille1 is the length (idLong): empty when the article has none.
+        Dim req = (From s In dc.StatAchats
+                   Where s.date >= StartDate _
+                   And s.date <= EndDate
+                   Select magasin = s.FournMag.raison_sociale, s.date, s.Article.codeB_EAN, modele = s.Model.nom,
+                          couleur = s.couleur.nom, taille = s.Taille.nom, longueur = s.Taille1.nom,
+                          s.quantite, s.prixAchat, s.prixVente).ToList()
+
+        If req.Count <> 0 Then
+
+          Dim file As String = $"{ Application.StartupPath}\Data\StatsAchats_{StartDate:yyyyMMdd}_{EndDate:yyyyMMdd}.csv"
+
+          sbCsv.Clear()
+
+          sbCsv.AppendLine("Magasin;Date;Code barre;Modèle;Couleur;Taille;Longueur;Qte;P.A.;P.V.")
+
+          For Each l1 In req
+
+            Dim Ligne = String.Format("{0};{1:dd/MM/yyyy};{2};{3};{4};{5};{6};{7};{8};{9}", l1.magasin, l1.date,
+                                      l1.codeB_EAN, l1.modele, l1.couleur, l1.taille, l1.longueur,
+                                      l1.quantite, l1.prixAchat, l1.prixVente)
+
+            sbCsv.AppendLine(Ligne)
+
+            Application.DoEvents()
+          Next
+          IO.File.WriteAllText(file, sbCsv.ToString(), Text.Encoding.Default)
+          sb.AppendLine(file)
+        End If
+
+        frmWait.Hide()
+
+        If sb.Length Then
+          Using frm As New frmExtendedMessage
+            frm.Add(sb.ToString(), frmExtendedMessage.MessageLevel.Info)
+            frm.ShowDialog("Résultat de l'export des stats achats", "Voici la liste des fichiers générés:")
+          End Using
+        Else
+          SyvozaMessage.Show("Aucune stat d'achat n'a été trouvée sur la période", "Export des stats achats")
+        End If
+
+      Catch ex As Exception
+        frmWait.Hide()
+        Throw New cTools.SyvozaException("Erreur lors de l'export des stats achats", ex)
+      End Try
+
+    End Using
+  End Sub
+
 End Class
