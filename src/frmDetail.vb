@@ -523,4 +523,12 @@ Public Class frmDetail
     End Using
   End Sub
 
+  Public Shared Sub UpdateExtModule()
+    'mise à jour du module et de ses fichiers associés par l'hôte
+    Dim associatedFiles As New List(Of cExtModuleAssociatedFile)
+    AddModuleAssociatedFiles(associatedFiles)
+
+    cExtModuleUpdater.UpdateModule(GetType(frmDetail).Assembly, associatedFiles)
+  End Sub
+
 End Class

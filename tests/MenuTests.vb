@@ -13,7 +13,12 @@ Public Class MenuTests
     Assert.Equal(New String() {"ExportLignesVente", "ExportVentes", "ExportStatA", "ExportRetroDetail", "ExportRetro", Nothing, "UpdateExtModule"},
                  buttons.Select(Function(b) b.MethodName))
     Assert.True(buttons(5).IsSeparator)
-    Assert.All(buttons.Where(Function(b) Not b.IsSeparator), Sub(b) Assert.NotNull(b.Image))
+    ' The host calls the Public Shared method of frmDetail that each entry names.
+    Assert.All(buttons.Where(Function(b) Not b.IsSeparator),
+               Sub(b)
+                 Assert.NotNull(b.Image)
+                 Assert.NotNull(GetType(frmDetail).GetMethod(b.MethodName, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static, Nothing, Type.EmptyTypes, Nothing))
+               End Sub)
   End Sub
 
   <Fact>
