@@ -43,4 +43,14 @@ Public Class ExportLignesVenteTests
                  TestHost.ReadCsv("LignesVentes_Mag B_20260301_20260331.csv").Skip(1).Single())
   End Sub
 
+  <Fact>
+  Public Sub AnnulerOnTheOptionsDialogEndsTheExportWithoutAFile()
+    TestHost.Prepare(Receipts)
+
+    Dim shown = TestHost.RunExport(AddressOf frmDetail.ExportLignesVente, #3/1/2026#, #3/31/2026#, "btCancel")
+
+    Assert.Null(shown)
+    Assert.Empty(Directory.GetFiles(TestHost.DataFolder))
+  End Sub
+
 End Class

@@ -44,8 +44,8 @@ Friend Class TestHost
 
   ''' <summary>
   ''' Runs an export as the host does: gives the period, ticks the named options if an options
-  ''' dialog comes, and closes the result dialog or message at the end. Returns what that showed:
-  ''' its title, header and text.
+  ''' dialog comes (or answers Annuler there when they name btCancel), and closes the result
+  ''' dialog or message at the end. Returns what that showed: its title, header and text.
   ''' </summary>
   Public Shared Function RunExport(export As Action, startDate As Date, endDate As Date, ParamArray options As String()) As String
     Dim shown As String = Nothing
@@ -55,20 +55,22 @@ Friend Class TestHost
       AddHandler timer.Tick,
         Sub()
           For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not answered.Contains(f)).ToList()
+            Dim button = "btOK"
             If TypeOf frm Is frmEnterDates Then
               CType(frm.Controls("dtpDebut"), DateTimePicker).Value = startDate
               CType(frm.Controls("dtpFin"), DateTimePicker).Value = endDate
             ElseIf TypeOf frm Is extExportData.frmLignesVenteOptions Then
-              For Each name In options
+              For Each name In options.Where(Function(n) TypeOf frm.Controls(n) Is CheckBox)
                 CType(frm.Controls(name), CheckBox).Checked = True
               Next
+              If options.Contains("btCancel") Then button = "btCancel"
             ElseIf TypeOf frm Is frmBaseDlg Then
               shown = String.Join(vbLf, {frm.Text}.Concat(frm.Controls.Cast(Of Control)().Where(Function(c) TypeOf c IsNot Button).Select(Function(c) c.Text)))
             Else
               Continue For
             End If
             answered.Add(frm)
-            CType(frm.Controls("btOK"), Button).PerformClick()
+            CType(frm.Controls(button), Button).PerformClick()
           Next
         End Sub
       timer.Start()
