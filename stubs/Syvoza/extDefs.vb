@@ -2,18 +2,17 @@
 ' hands to the host. Not the host's code.
 Namespace slBase.extDefs
 
-  ''' <summary>A ribbon entry of a module: a button that calls the frmDetail method it names, or a separator.</summary>
+  ''' <summary>
+  ''' A ribbon entry of a module (in the tab and group given): a button that calls the frmDetail
+  ''' method it names, or a separator. The stand-in keeps what its window shows.
+  ''' </summary>
   Public Class cMenuDest
-    Public ReadOnly Property Tab As String
-    Public ReadOnly Property Group As String
     Public ReadOnly Property Text As String
     Public ReadOnly Property MethodName As String
     Public ReadOnly Property Image As Image
     Public ReadOnly Property ToolTip As String
 
     Public Sub New(tab As String, group As String, text As String, methodName As String, image As Image, toolTip As String)
-      Me.Tab = tab
-      Me.Group = group
       Me.Text = text
       Me.MethodName = methodName
       Me.Image = image
@@ -22,8 +21,6 @@ Namespace slBase.extDefs
 
     ''' <summary>A separator.</summary>
     Public Sub New(tab As String, group As String)
-      Me.Tab = tab
-      Me.Group = group
     End Sub
 
     Public ReadOnly Property IsSeparator As Boolean

@@ -18,7 +18,7 @@ Namespace slBase
     End Sub
 
     ''' <summary>Adds a button that closes the dialog with the given result.</summary>
-    Protected Function AddButton(name As String, text As String, result As DialogResult, x As Integer, y As Integer) As Button
+    Friend Function AddButton(name As String, text As String, result As DialogResult, x As Integer, y As Integer) As Button
       Dim bt As New Button With {.Name = name, .Text = text, .DialogResult = result, .Location = New Point(x, y)}
       Controls.Add(bt)
       Return bt
