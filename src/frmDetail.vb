@@ -125,7 +125,7 @@ Public Class frmDetail
               If StatusLine Is Nothing Then
                 dtPointage = ""
               Else
-                dtPointage = StatusLine.date.ToString("d")
+                dtPointage = StatusLine.date.ToString("dd/MM/yyyy")
               End If
 
               Dim Ligne = String.Format("{0};{1:dd/MM/yyyy};{2};{3};{4};{5};{6};{7};{8}", l1.numero, l1.dateLivr,

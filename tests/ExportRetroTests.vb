@@ -28,7 +28,7 @@ Public Class ExportRetroTests
     Dim header = "Numéro;date;Expéditeur;Destinataire;Qte;Mt. Entrée;Mt. Sortie;Pointé;Date"
     Dim magA = TestHost.ReadCsv("Retrocessions_Mag A_20260301_20260331.csv")
     Assert.Equal(header, magA(0))
-    Assert.Equal({"N10;05/03/2026;Mag A;Mag B;-5.00;;42.5000;oui;03/08/2026", "N11;10/03/2026;Mag A;Fourn C;2.00;6.0000;;;"},
+    Assert.Equal({"N10;05/03/2026;Mag A;Mag B;-5.00;;42.5000;oui;08/03/2026", "N11;10/03/2026;Mag A;Fourn C;2.00;6.0000;;;"},
                  magA.Skip(1).OrderBy(Function(l) l))
     Dim magB = TestHost.ReadCsv("Retrocessions_Mag B_20260301_20260331.csv")
     Assert.Equal({header, "N12;31/03/2026;Mag B;Fourn C;-1.00;;7.0000;;", "N13;01/03/2026;Mag B;Mag A;3.00;3.0000;;;"},
