@@ -4,17 +4,15 @@ Imports System.Data.Linq
 Imports System.Data.Common
 Imports System.Data.Linq.Mapping
 
-'Model_Article_couleur_Taille
-
+''' <summary>
+''' Mapped to dbo.Article. Every setter raises PropertyChanging before and PropertyChanged
+''' after writing, and only when the value differs, so change tracking sees the old value
+''' first.
+''' </summary>
 <Table(Name:="dbo.Article")>
 Public Class Article
     Implements System.ComponentModel.INotifyPropertyChanging, System.ComponentModel.INotifyPropertyChanged
 
-    ''' <summary>
-    ''' Mapped to dbo.Article. Every setter raises PropertyChanging before and PropertyChanged
-    ''' after writing, and only when the value differs, so change tracking sees the old value
-    ''' first.
-    ''' </summary>
     Private _id As Long
     Private _idMod As Integer
     Private _idCoul As Integer

@@ -4,16 +4,14 @@ Imports System.Data.Linq
 Imports System.Data.Common
 Imports System.Data.Linq.Mapping
 
-'Model_Article_couleur_Taille
-
+''' <summary>
+''' Mapped to dbo.Model, with the same notification pattern as Article: PropertyChanging
+''' before each write, PropertyChanged after, and nothing when the value is unchanged.
+''' </summary>
 <Table(Name:="dbo.Model")>
 Public Class Model
     Implements System.ComponentModel.INotifyPropertyChanging, System.ComponentModel.INotifyPropertyChanged
 
-    ''' <summary>
-    ''' Mapped to dbo.Model, with the same notification pattern as Article: PropertyChanging
-    ''' before each write, PropertyChanged after, and nothing when the value is unchanged.
-    ''' </summary>
     Private _id As Integer
     Private _nom As String
     Private _idSCat As Integer
